@@ -147,8 +147,8 @@ Module StringExtensions
         If String.IsNullOrEmpty(str) Then
             Return ""
         End If
-        ' A Length of zero or less is raised to 1, so at least the last character comes back.
-        If Length < 1 Then Length = 1
+        ' A negative Length is treated as 0 and gives an empty string.
+        If Length < 0 Then Length = 0
         If str.Length > Length Then
             Return str.Substring(str.Length - Length, Length)
         End If

@@ -76,8 +76,8 @@ Module StringExtensions
     ' VB Right
     Public Function Right(ByVal str As String, ByVal Length As Integer) As String
         If String.IsNullOrEmpty(str) Then Return ""
-        ' Lengths below 1 are raised to 1, so Right("abc", 0) returns "c".
-        If Length < 1 Then Length = 1
+        ' A negative Length is treated as 0 and gives an empty string, as in Left.
+        If Length < 0 Then Length = 0
         If str.Length > Length Then
             Return str.Substring(str.Length - Length, Length)
         End If

@@ -177,10 +177,9 @@ namespace QUAROTRO
                 return "";
             else
             {
-                // A Length below 1 becomes 1, so Right("abc", 0) returns "c", unlike Left, which
-                // returns "".
-                if (Length < 1)
-                    Length = 1;
+                // A negative Length becomes 0 and gives "", as in Left.
+                if (Length < 0)
+                    Length = 0;
                 if (str.Length > Length)
                     return str.Substring(str.Length - Length, Length);
                 else

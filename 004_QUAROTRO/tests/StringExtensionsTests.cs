@@ -25,7 +25,7 @@ namespace QUAROTRO.Tests
         {
             Assert.Equal("", StringExtensions.Left("abc", -1));
             Assert.Equal("ab", StringExtensions.Left("abc", 2));
-            Assert.Equal("c", StringExtensions.Right("abc", 0));
+            Assert.Equal("", StringExtensions.Right("abc", 0));
             Assert.Equal("bc", StringExtensions.Right("abc", 2));
             Assert.Equal("cd", StringExtensions.Mid("abcdef", 3, 2));
             Assert.Equal("cdef", StringExtensions.Mid("abcdef", 3, 10));
