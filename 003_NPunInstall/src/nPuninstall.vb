@@ -75,10 +75,11 @@ Public Class NPuninstall
                 Catch ex As Exception
                 End Try
             End If
+            If System.IO.Directory.Exists(installPath) Then Throw New System.IO.IOException(installPath)
             MsgBox("系統已解除安裝！", MsgBoxStyle.Information, systemTitle)
         Catch ex As Exception
-            ' Shown only when the Start-menu lookup itself throws. Errors from the inner deletes
-            ' are swallowed.
+            ' Shown when the install folder remains, or when the Start-menu lookup itself throws.
+            ' Errors from the inner deletes are swallowed.
             MsgBox("系統已解除安裝，但無法完全移除程式或資料！", MsgBoxStyle.Information, systemTitle)
         End Try
 
