@@ -1,7 +1,5 @@
 using System;
 using System.Text;
-using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using System.IO;
 
 
@@ -38,7 +36,7 @@ namespace QUAROTRO
             {
                 // The short-length test comes first so that Substring is never asked for more
                 // characters than str holds.
-                if (str.Length < sign.Length || Operators.CompareString(str.Substring(0, sign.Length), sign, false) != 0)
+                if (str.Length < sign.Length || str.Substring(0, sign.Length) != sign)
                     str = sign + str;
                 return str;
             }
@@ -57,7 +55,7 @@ namespace QUAROTRO
             else
             {
                 if (str.Length >= sign.Length)
-                    if (Operators.CompareString(str.Substring(0, sign.Length), sign, false) == 0)
+                    if (str.Substring(0, sign.Length) == sign)
                         str = str.Substring(sign.Length);
                 return str;
             }
@@ -80,7 +78,7 @@ namespace QUAROTRO
                     str += sign;
                 else
                 {
-                    if (Operators.CompareString(str.Substring(str.Length - sign.Length), sign, false) != 0)
+                    if (str.Substring(str.Length - sign.Length) != sign)
                         str += sign;
                 }
                 return str;
@@ -100,7 +98,7 @@ namespace QUAROTRO
             else
             {
                 if (str.Length >= sign.Length)
-                    if (Operators.CompareString(str.Substring(str.Length - sign.Length), sign, false) == 0)
+                    if (str.Substring(str.Length - sign.Length) == sign)
                         str = str.Substring(0, str.Length - sign.Length);
                 return str;
             }
@@ -194,10 +192,10 @@ namespace QUAROTRO
         {
             // A char converts to a one-character string, so this branch is reached only by the
             // ToString result, never by '\0' itself; '\0' becomes "\0", which is not empty.
-            if (string.IsNullOrEmpty(Conversions.ToString(source)))
+            if (string.IsNullOrEmpty(source.ToString()))
                 return check1;
             else
-                return Conversions.ToChar(Interaction.IIf(source == check1, check2, check1));
+                return source == check1 ? check2 : check1;
         }
 
         public static string SwitchString(string source, string check1, string check2 = "")
@@ -205,7 +203,7 @@ namespace QUAROTRO
             if (string.IsNullOrEmpty(source))
                 return check1;
             else
-                return Conversions.ToString(Interaction.IIf(Operators.CompareString(source, check1, false) == 0, check2, check1));
+                return source == check1 ? check2 : check1;
         }
 
         //****************************************************************
@@ -258,7 +256,7 @@ namespace QUAROTRO
                 {
                     // Null or empty input becomes Length spaces; a Length of zero or less always
                     // gives "".
-                    return Strings.StrDup(Length, " ");
+                    return new string(' ', Length);
                 }
                 else
                 {
@@ -316,7 +314,7 @@ namespace QUAROTRO
         //****************************************************************
         public static int ToValue(char ch)
         {
-            if (string.IsNullOrEmpty(Conversions.ToString(ch)))
+            if (string.IsNullOrEmpty(ch.ToString()))
                 return 0;
             else
             {
@@ -336,13 +334,8 @@ namespace QUAROTRO
                     }
 
                 }
-                catch (Exception ex)
+                catch (Exception)
                 {
-                    // The exception is recorded and cleared for VB Err state, then swallowed so a
-                    // non-digit always returns 0.
-                    ProjectData.SetProjectError(ex);
-                    Exception err = ex;
-                    ProjectData.ClearProjectError();
                     return 0;
                 }
             }
@@ -424,7 +417,7 @@ namespace QUAROTRO
                 // Only the exact hh:mm:ss shape is accepted; "9:05:00" fails on length.
                 if (str.Length == 8)
                 {
-                    if (Operators.CompareString(Conversions.ToString(str[2]), ":", false) == 0 & Operators.CompareString(Conversions.ToString(str[5]), ":", false) == 0)
+                    if (str[2] == ':' && str[5] == ':')
                     {
                         string stBuf = str.Substring(0, 2);
                         string stBuf2 = str.Substring(3, 2);
@@ -432,7 +425,7 @@ namespace QUAROTRO
                         // Ordinal string comparison is used on fields that are already known to be
                         // two digits, so "23" < "24" passes and "24" fails. This accepts 00:00:00
                         // through 23:59:59 only.
-                        if (isAllDigits(stBuf) && Operators.CompareString(stBuf, "24", false) < 0 && isAllDigits(stBuf2) && Operators.CompareString(stBuf2, "60", false) < 0 && isAllDigits(stBuf3) && Operators.CompareString(stBuf3, "60", false) < 0)
+                        if (isAllDigits(stBuf) && string.CompareOrdinal(stBuf, "24") < 0 && isAllDigits(stBuf2) && string.CompareOrdinal(stBuf2, "60") < 0 && isAllDigits(stBuf3) && string.CompareOrdinal(stBuf3, "60") < 0)
                             return true;
                     }
                 }
@@ -460,11 +453,8 @@ namespace QUAROTRO
                         FileInfo fs = new FileInfo(FilePath);
                         return fs.Length;
                     }
-                    catch (Exception ex)
+                    catch (Exception)
                     {
-                        ProjectData.SetProjectError(ex);
-                        Exception err = ex;
-                        ProjectData.ClearProjectError();
                     }
                 }
 
