@@ -10,7 +10,7 @@ namespace QUAROTRO
     /// Static helpers for text, numbers and file size; each method returns a fixed fallback on null
     /// or empty input instead of throwing.
     /// </summary>
-    internal sealed class StringExtensions
+    internal static class StringExtensions
     {
         //****************************************************************
         //* Swap Data by ByRef.
@@ -218,9 +218,8 @@ namespace QUAROTRO
                 // ASCII encoding turns every non-ASCII character into '?', which fails the '0'-'9'
                 // test, so full-width digits are rejected.
                 byte[] B = Encoding.ASCII.GetBytes(str);
-                int i = B.Length - 1;
-                for (int j = 0, cs = i; j <= cs; j += 1)
-                    if (B[j] < 48 | B[j] > 57)
+                for (int i = 0; i < B.Length; i++)
+                    if (B[i] < 48 | B[i] > 57)
                         return false;
                 return true;
             }
@@ -238,9 +237,8 @@ namespace QUAROTRO
                 // Same ASCII byte test as isAllDigits with the result inverted; empty input
                 // returns NullIsTrue, true by default.
                 byte[] B = Encoding.ASCII.GetBytes(str);
-                int i = B.Length - 1;
-                for (int j = 0, cs = i; j <= cs; j += 1)
-                    if (B[j] < 48 | B[j] > 57)
+                for (int i = 0; i < B.Length; i++)
+                    if (B[i] < 48 | B[i] > 57)
                         return true;
                 return false;
             }
@@ -290,22 +288,22 @@ namespace QUAROTRO
                 // Non-ASCII characters become '?' bytes, and every byte that is not a digit or '-'
                 // is skipped, so "1,234" gives 1234 and "12a3" gives 123.
                 byte[] stB = Encoding.ASCII.GetBytes(str);
-                int i = 0;
+                int number = 0;
                 // A '-' anywhere makes the whole result negative, so "5-3" gives -53 and "--7"
                 // still gives -7.
-                bool mSign = false;
-                for (int j = 0, cs = stB.Length - 1; j <= cs; j += 1)
+                bool isNegative = false;
+                for (int j = 0; j < stB.Length; j++)
                 {
                     if (stB[j] > 47 & stB[j] < 58)
-                        i = checked(i * 10 + (stB[j] - 48));
+                        number = checked(number * 10 + (stB[j] - 48));
                     else
                         if (stB[j] == 45)
-                        mSign = true;
+                        isNegative = true;
                 }
-                if (mSign)
-                    return 0 - i;
+                if (isNegative)
+                    return -number;
                 else
-                    return i;
+                    return number;
             }
         }
 
@@ -322,9 +320,9 @@ namespace QUAROTRO
                 {
                     // Convert.ToByte throws for chars above 255; that case is caught below and
                     // yields 0.
-                    byte i = (Convert.ToByte(ch));
+                    byte i = Convert.ToByte(ch);
 
-                    if ((i > 47 & i < 58))
+                    if (i > 47 & i < 58)
                     {
                         return i - 48;
                     }
@@ -352,7 +350,7 @@ namespace QUAROTRO
             else
             {
                 int ret = 0;
-                for (int i = 0, cs = str.Length - 1; i <= cs; i += 1)
+                for (int i = 0; i < str.Length; i++)
                     if (str[i] == Check)
                         ret += 1;
                 return ret;
@@ -373,9 +371,9 @@ namespace QUAROTRO
                 // UTF-32 gives 4 little-endian bytes per code point, so B[i+1] or B[i+2] being
                 // non-zero means a value above 0xFF. A surrogate pair counts once.
                 byte[] B = Encoding.UTF32.GetBytes(str);
-                for (int i = 0, cs = B.Length - 1; i <= cs; i += 4)
+                for (int i = 0; i < B.Length; i += 4)
                 {
-                    if ((B[i + 2] > 0 | B[i + 1] > 0))
+                    if (B[i + 2] > 0 | B[i + 1] > 0)
                         ret += 1;
                     else
                     {
@@ -419,13 +417,13 @@ namespace QUAROTRO
                 {
                     if (str[2] == ':' && str[5] == ':')
                     {
-                        string stBuf = str.Substring(0, 2);
-                        string stBuf2 = str.Substring(3, 2);
-                        string stBuf3 = str.Substring(6, 2);
+                        string hh = str.Substring(0, 2);
+                        string mm = str.Substring(3, 2);
+                        string ss = str.Substring(6, 2);
                         // Ordinal string comparison is used on fields that are already known to be
                         // two digits, so "23" < "24" passes and "24" fails. This accepts 00:00:00
                         // through 23:59:59 only.
-                        if (isAllDigits(stBuf) && string.CompareOrdinal(stBuf, "24") < 0 && isAllDigits(stBuf2) && string.CompareOrdinal(stBuf2, "60") < 0 && isAllDigits(stBuf3) && string.CompareOrdinal(stBuf3, "60") < 0)
+                        if (isAllDigits(hh) && string.CompareOrdinal(hh, "24") < 0 && isAllDigits(mm) && string.CompareOrdinal(mm, "60") < 0 && isAllDigits(ss) && string.CompareOrdinal(ss, "60") < 0)
                             return true;
                     }
                 }
@@ -450,8 +448,8 @@ namespace QUAROTRO
                     {
                         // The file can vanish or be denied between Exists and Length; the catch
                         // turns that into -1.
-                        FileInfo fs = new FileInfo(FilePath);
-                        return fs.Length;
+                        FileInfo fileInfo = new FileInfo(FilePath);
+                        return fileInfo.Length;
                     }
                     catch (Exception)
                     {
