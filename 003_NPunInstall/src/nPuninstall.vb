@@ -6,7 +6,7 @@ Public Class NPuninstall
     Const NPsetup As String = "NPsetup"
 
     Private Sub NPuninstall_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim installPath As String, InstallPathSave As String, timeSleep As Integer = 0
+        Dim installPath As String, timeSleep As Integer = 0
         Dim setupProcesses() As System.Diagnostics.Process = System.Diagnostics.Process.GetProcessesByName(NPsetup)
         ' Waits until no NPsetup process remains, checking once a second. After 11 checks the
         ' first match is killed and the count restarts. A failed kill is ignored and waiting goes
@@ -23,10 +23,6 @@ Public Class NPuninstall
                 timeSleep = 0
             End If
         Loop
-        InstallPathSave = Application.StartupPath
-        If Microsoft.VisualBasic.Right(InstallPathSave, 1) <> "\" Then
-            InstallPathSave = InstallPathSave & "\"
-        End If
         ' Falls back to the startup folder when no PRSB InstallPath setting is stored.
         installPath = GetSetting("PRSB", "main", "InstallPath", Application.StartupPath)
         Try
@@ -44,7 +40,7 @@ Public Class NPuninstall
         Catch ex As Exception
 
         End Try
-        Dim linkPath As String, desktopPath As String
+        Dim linkPath As String, startMenuPath As String
         linkPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop) & "\業務資料傳輸系統.lnk"
         Try
             If System.IO.File.Exists(linkPath) Then
@@ -52,14 +48,14 @@ Public Class NPuninstall
             End If
         Catch ex As Exception
         End Try
-        desktopPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.StartMenu) & company
+        startMenuPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.StartMenu) & company
         Try
-            If System.IO.Directory.Exists(desktopPath) Then
-                linkPath = desktopPath & "\業務資料傳輸系統.lnk"
+            If System.IO.Directory.Exists(startMenuPath) Then
+                linkPath = startMenuPath & "\業務資料傳輸系統.lnk"
                 If System.IO.File.Exists(linkPath) Then
                     System.IO.File.Delete(linkPath)
                 End If
-                linkPath = desktopPath & "\解除安裝-業務資料傳輸系統.lnk"
+                linkPath = startMenuPath & UnInstallLink & ".lnk"
                 Try
                     If System.IO.File.Exists(linkPath) Then
                         System.IO.File.Delete(linkPath)
@@ -69,8 +65,8 @@ Public Class NPuninstall
                 Try
                     ' Only top-level files are counted, so the recursive delete also removes any
                     ' subfolders.
-                    If System.IO.Directory.GetFiles(desktopPath, "*").Length = 0 Then
-                        System.IO.Directory.Delete(desktopPath, True)
+                    If System.IO.Directory.GetFiles(startMenuPath, "*").Length = 0 Then
+                        System.IO.Directory.Delete(startMenuPath, True)
                     End If
                 Catch ex As Exception
                 End Try
