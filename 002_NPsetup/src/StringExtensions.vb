@@ -15,7 +15,7 @@ Module StringExtensions
         Return str
     End Function
 
-    ' to delete LeftOut, but only once
+    ' to delete sign on the left of string, but only once
     Public Function LeftOut(ByVal str As String, Optional ByVal sign As String = "\") As String
         If String.IsNullOrEmpty(str) Then Return ""
         If String.IsNullOrEmpty(sign) Then Return str
@@ -91,7 +91,8 @@ Module StringExtensions
     End Function
     Public Function [SwitchString](ByVal source As String, ByVal check1 As String, Optional ByVal check2 As String = "") As String
         If String.IsNullOrEmpty(source) Then Return check1
-        Return IIf(source = check1, check2, check1) : End Function
+        Return IIf(source = check1, check2, check1)
+    End Function
 
     Public Function isAllDigits(ByVal str As String, Optional ByVal NullIsTrue As Boolean = False) As Boolean
         If String.IsNullOrEmpty(str) Then Return NullIsTrue
