@@ -268,7 +268,7 @@ Module StringExtensions
             ' them.
             Dim s As Byte = Convert.ToByte(ch)
             If s > 47 And s < 58 Then
-                Return s - &H30 '0~9的ACSII值
+                Return s - &H30 '0~9的ASCII值
             Else
                 Return 0
             End If

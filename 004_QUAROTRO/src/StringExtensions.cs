@@ -190,8 +190,8 @@ namespace QUAROTRO
         //****************************************************************
         public static char Switch(char source, char check1 = '*', char check2 = '\0')
         {
-            // A char converts to a one-character string, so this branch is reached only by the
-            // ToString result, never by '\0' itself; '\0' becomes "\0", which is not empty.
+            // A char always gives a one-character string, '\0' included, so this branch is never
+            // taken.
             if (string.IsNullOrEmpty(source.ToString()))
                 return check1;
             else
